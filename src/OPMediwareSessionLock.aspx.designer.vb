@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Partial Public Class OP_OPMediwareSessionLock
+Partial Public Class OP_OPSysatroSessionLock
 
     '''<summary>
     '''ScriptManager1 control.

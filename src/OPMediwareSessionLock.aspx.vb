@@ -7,7 +7,7 @@ Imports System.Data
 
 Imports Cylaza.Mediware.CAS.Domain
 
-Partial Class OP_OPMediwareSessionLock
+Partial Class OP_OPSysatroSessionLock
     Inherits System.Web.UI.Page
     Dim _genFun As New GenFunction()
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -11,6 +11,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class op_opsysatrosessionlock_aspx
         Inherits Global.OP_OPSysatroSessionLock
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These shared fields are filled once per application domain by the first instance and
