@@ -17,7 +17,7 @@ database() {
         su postgres -c "psql -qc \"CREATE ROLE lockadmin LOGIN PASSWORD 'lockadmin'\""
     su postgres -c "psql -qtAc \"SELECT 1 FROM pg_database WHERE datname = 'translock'\"" | grep -q 1 ||
         su postgres -c "createdb -O lockadmin translock"
-    PGPASSWORD=lockadmin psql -q -h 127.0.0.1 -U lockadmin -d translock -f src/App_Data/schema.sql
+    PGPASSWORD=lockadmin PGOPTIONS=--client-min-messages=warning psql -q -h 127.0.0.1 -U lockadmin -d translock -f src/App_Data/schema.sql
 }
 
 serve() {
