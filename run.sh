@@ -59,7 +59,7 @@ if [ "${1:-}" = test ]; then
     dotnet build tests/Tests.vbproj -nologo -v q
     serve
     export SITE_URL=http://127.0.0.1:$PORT SITE_DIR=$ROOT/src
-    mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Tests.dll -noshadow | tee "$RUN/tests.log"
+    mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Tests.dll -noshadow | tee "$RUN/tests.log" || true
     sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2 \3/p' "$RUN/tests.log" |
         { read -r total errors failed; echo "$((total - errors - failed)) passed, $((errors + failed)) failed"; [ "$((errors + failed))" = 0 ]; }
 else

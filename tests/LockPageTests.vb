@@ -151,7 +151,7 @@ Public Class LockPageTests
     <Fact>
     Public Sub ReleaseEndsTheHoldingSessionAndRemovesTheLock()
         Dim ho As String = NewHospital()
-        Using holder As New NpgsqlConnection(LockDb)
+        Using holder As New NpgsqlConnection(LockDb & ";Pooling=false")
             holder.Open()
             Dim vsc As String = AddLock(8, ho, "HELD-" & ho, holder.ProcessID)
             Dim browser As New Browser()
