@@ -33,10 +33,12 @@ Namespace Cylaza.Mediware.CAS.Domain
         ''' </summary>
         Friend Function ReleaseLock(ByVal selectcase As String, ByVal vscslno As String, ByVal docode As String, ByVal orasid As String, ByVal oraSerial As String, ByVal tscrn As String, ByVal websessionid As String) As Boolean
             Dim sql As String = "WITH released AS (DELETE FROM trans_lock WHERE lock_type::text = @p0 AND vsc_slnouniq::text = @p1 AND do_code = @p2 AND opn_orasid::text = @p3 AND opn_oraserial::text = @p4 AND trc_screen = @p5"
-            If websessionid Is Nothing Then
-                Return Query(sql & " RETURNING opn_orasid) SELECT pg_terminate_backend(opn_orasid) FROM released", selectcase, vscslno, docode, orasid, oraSerial, tscrn).Rows.Count > 0
+            Dim values As New List(Of Object) From {selectcase, vscslno, docode, orasid, oraSerial, tscrn}
+            If websessionid IsNot Nothing Then
+                sql &= " AND trc_websessionid = @p6"
+                values.Add(websessionid)
             End If
-            Return Query(sql & " AND trc_websessionid = @p6 RETURNING opn_orasid) SELECT pg_terminate_backend(opn_orasid) FROM released", selectcase, vscslno, docode, orasid, oraSerial, tscrn, websessionid).Rows.Count > 0
+            Return Query(sql & " RETURNING opn_orasid) SELECT pg_terminate_backend(opn_orasid) FROM released", values.ToArray()).Rows.Count > 0
         End Function
     End Module
 End Namespace
