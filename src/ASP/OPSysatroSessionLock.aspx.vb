@@ -110,21 +110,13 @@ Namespace ASP
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControl__control2() As HtmlHead
             Dim head As New HtmlHead("head")
-            Dim title As HtmlTitle = __BuildControl__control3()
-            Dim meta As HtmlMeta
-            Dim styleLink, recordLink, jqueryLink, paginationLink As HtmlLink
             Dim parser As IParserAccessor = head
-            parser.AddParsedSubObject(title)
-            meta = __BuildControl__control4()
-            parser.AddParsedSubObject(meta)
-            styleLink = __BuildControl__control5()
-            parser.AddParsedSubObject(styleLink)
-            recordLink = __BuildControl__control6()
-            parser.AddParsedSubObject(recordLink)
-            jqueryLink = __BuildControl__control7()
-            parser.AddParsedSubObject(jqueryLink)
-            paginationLink = __BuildControl__control8()
-            parser.AddParsedSubObject(paginationLink)
+            parser.AddParsedSubObject(__BuildControl__control3())
+            parser.AddParsedSubObject(__BuildControl__control4())
+            parser.AddParsedSubObject(__BuildControl__control5())
+            parser.AddParsedSubObject(__BuildControl__control6())
+            parser.AddParsedSubObject(__BuildControl__control7())
+            parser.AddParsedSubObject(__BuildControl__control8())
             ' With this delegate set, the head renders only what __Render__control2 writes, not
             ' its child list as such.
             head.SetRenderMethodDelegate(New RenderMethod(AddressOf __Render__control2))
@@ -282,34 +274,20 @@ Namespace ASP
             selectControl.ID = "SessionSelect"
             DirectCast(selectControl, IAttributeAccessor).SetAttribute("style", "margin-left: 1%")
             DirectCast(selectControl, IAttributeAccessor).SetAttribute("onchange", "selectchange()")
-            Dim item1 As ListItem = __BuildControl__control10()
-            Dim item10, item11, item12, item13, item2, item3, item4, item5, item6, item7, item8, item9 As ListItem
             Dim parser As IParserAccessor = selectControl
-            parser.AddParsedSubObject(item1)
-            item2 = __BuildControl__control11()
-            parser.AddParsedSubObject(item2)
-            item3 = __BuildControl__control12()
-            parser.AddParsedSubObject(item3)
-            item4 = __BuildControl__control13()
-            parser.AddParsedSubObject(item4)
-            item5 = __BuildControl__control14()
-            parser.AddParsedSubObject(item5)
-            item6 = __BuildControl__control15()
-            parser.AddParsedSubObject(item6)
-            item7 = __BuildControl__control16()
-            parser.AddParsedSubObject(item7)
-            item8 = __BuildControl__control17()
-            parser.AddParsedSubObject(item8)
-            item9 = __BuildControl__control18()
-            parser.AddParsedSubObject(item9)
-            item10 = __BuildControl__control19()
-            parser.AddParsedSubObject(item10)
-            item11 = __BuildControl__control20()
-            parser.AddParsedSubObject(item11)
-            item12 = __BuildControl__control21()
-            parser.AddParsedSubObject(item12)
-            item13 = __BuildControl__control22()
-            parser.AddParsedSubObject(item13)
+            parser.AddParsedSubObject(__BuildControl__control10())
+            parser.AddParsedSubObject(__BuildControl__control11())
+            parser.AddParsedSubObject(__BuildControl__control12())
+            parser.AddParsedSubObject(__BuildControl__control13())
+            parser.AddParsedSubObject(__BuildControl__control14())
+            parser.AddParsedSubObject(__BuildControl__control15())
+            parser.AddParsedSubObject(__BuildControl__control16())
+            parser.AddParsedSubObject(__BuildControl__control17())
+            parser.AddParsedSubObject(__BuildControl__control18())
+            parser.AddParsedSubObject(__BuildControl__control19())
+            parser.AddParsedSubObject(__BuildControl__control20())
+            parser.AddParsedSubObject(__BuildControl__control21())
+            parser.AddParsedSubObject(__BuildControl__control22())
             Return selectControl
         End Function
 
@@ -414,37 +392,25 @@ Namespace ASP
         ''' </summary>
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Sub __BuildControl__control9(ByVal __ctrl As Control)
-            Dim sessionSelectControl As HtmlSelect
-            Dim getLockButton, killButton As Button
-            Dim vscHidden, orasid, oraSerial, docode, tscrn, webSession As HtmlInputHidden
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                <b style=""margin-left: -20%"">Lock Type</b>" & vbCrLf & "                                "))
-            sessionSelectControl = __BuildControlSessionSelect()
-            parser.AddParsedSubObject(sessionSelectControl)
+            parser.AddParsedSubObject(__BuildControlSessionSelect())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            getLockButton = __BuildControlGetLockBtn()
-            parser.AddParsedSubObject(getLockButton)
+            parser.AddParsedSubObject(__BuildControlGetLockBtn())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            killButton = __BuildControlKillBtn()
-            parser.AddParsedSubObject(killButton)
+            parser.AddParsedSubObject(__BuildControlKillBtn())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            vscHidden = __BuildControlvscslnohidden()
-            parser.AddParsedSubObject(vscHidden)
+            parser.AddParsedSubObject(__BuildControlvscslnohidden())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            orasid = __BuildControlorasidHidden()
-            parser.AddParsedSubObject(orasid)
+            parser.AddParsedSubObject(__BuildControlorasidHidden())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            oraSerial = __BuildControloraSerialHidden()
-            parser.AddParsedSubObject(oraSerial)
+            parser.AddParsedSubObject(__BuildControloraSerialHidden())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            docode = __BuildControldocodeHidden()
-            parser.AddParsedSubObject(docode)
+            parser.AddParsedSubObject(__BuildControldocodeHidden())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                "))
-            tscrn = __BuildControltscrnHidden()
-            parser.AddParsedSubObject(tscrn)
+            parser.AddParsedSubObject(__BuildControltscrnHidden())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    "))
-            webSession = __BuildControltscwebsessionid()
-            parser.AddParsedSubObject(webSession)
+            parser.AddParsedSubObject(__BuildControltscwebsessionid())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
         End Sub
 
@@ -469,10 +435,8 @@ Namespace ASP
         ''' </summary>
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Sub __BuildControl__control23(ByVal __ctrl As UpdatePanelTriggerCollection)
-            Dim getLockTrigger As AsyncPostBackTrigger = __BuildControl__control24()
-            __ctrl.Add(getLockTrigger)
-            Dim killTrigger As AsyncPostBackTrigger = __BuildControl__control25()
-            __ctrl.Add(killTrigger)
+            __ctrl.Add(__BuildControl__control24())
+            __ctrl.Add(__BuildControl__control25())
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()>
@@ -524,13 +488,12 @@ Namespace ASP
         ''' string.
         ''' </summary>
         Public Sub __DataBind__control29(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim container As RepeaterItem
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            container = CType(literal.BindingContainer, RepeaterItem)
+            Dim container As RepeaterItem = CType(literal.BindingContainer, RepeaterItem)
             ' The "/" in this pattern is the current culture's date separator, not a literal
             ' slash. Under a culture that uses "." the date shows as dd.MM.yyyy. Day and month are
             ' always two digits, day first.
-            literal.SetDataBoundString(0, System.Convert.ToString(DataBinder.Eval(container.DataItem, "ops_processdt", "{0:dd/MM/yyyy}"), System.Globalization.CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, DataBinder.Eval(container.DataItem, "ops_processdt", "{0:dd/MM/yyyy}"))
             ' ORASID and ORASERIAL fill the two cells styled display: none. The same values are
             ' written again into the row's hidden inputs by __DataBind__control31.
             literal.SetDataBoundString(1, System.Convert.ToString(container.DataItem("OPN_ORASID"), System.Globalization.CultureInfo.CurrentCulture))
@@ -586,9 +549,8 @@ Namespace ASP
         ''' becomes an empty value attribute.
         ''' </summary>
         Public Sub __DataBind__control31(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim container As RepeaterItem
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            container = CType(literal.BindingContainer, RepeaterItem)
+            Dim container As RepeaterItem = CType(literal.BindingContainer, RepeaterItem)
             literal.SetDataBoundString(0, System.Convert.ToString(container.DataItem("OPN_ORASERIAL"), System.Globalization.CultureInfo.CurrentCulture))
             literal.SetDataBoundString(1, System.Convert.ToString(container.DataItem("OPN_ORASID"), System.Globalization.CultureInfo.CurrentCulture))
             literal.SetDataBoundString(2, System.Convert.ToString(container.DataItem("VSC_SLNOUNIQ"), System.Globalization.CultureInfo.CurrentCulture))
@@ -602,15 +564,10 @@ Namespace ASP
         ''' </summary>
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Sub __BuildControl__control28(ByVal __ctrl As Control)
-            Dim rowStart As DataBoundLiteralControl = __BuildControl__control29()
-            Dim releaseButton As HtmlInputButton
-            Dim rowEnd As DataBoundLiteralControl
             Dim parser As IParserAccessor = __ctrl
-            parser.AddParsedSubObject(rowStart)
-            releaseButton = __BuildControl__control30()
-            parser.AddParsedSubObject(releaseButton)
-            rowEnd = __BuildControl__control31()
-            parser.AddParsedSubObject(rowEnd)
+            parser.AddParsedSubObject(__BuildControl__control29())
+            parser.AddParsedSubObject(__BuildControl__control30())
+            parser.AddParsedSubObject(__BuildControl__control31())
         End Sub
 
         ''' <summary>
@@ -640,11 +597,9 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Sub __BuildControl__control26(ByVal __ctrl As Control)
-            Dim rpt As Repeater
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                <div class=""spacerdiv""></div>" & vbCrLf & "                                "))
-            rpt = __BuildControlSessionLockSearch()
-            parser.AddParsedSubObject(rpt)
+            parser.AddParsedSubObject(__BuildControlSessionLockSearch())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
         End Sub
 
@@ -670,18 +625,13 @@ Namespace ASP
             Dim frm As New HtmlForm()
             form1 = frm
             frm.ID = "form1"
-            Dim manager As ScriptManager
-            Dim lockPanel, resultPanel As UpdatePanel
             Dim parser As IParserAccessor = frm
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5373, 881, True))
-            manager = __BuildControlScriptManager1()
-            parser.AddParsedSubObject(manager)
+            parser.AddParsedSubObject(__BuildControlScriptManager1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                        "))
-            lockPanel = __BuildControlupdpnl2()
-            parser.AddParsedSubObject(lockPanel)
+            parser.AddParsedSubObject(__BuildControlupdpnl2())
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6254, 262, True))
-            resultPanel = __BuildControlUpdatePanel1()
-            parser.AddParsedSubObject(resultPanel)
+            parser.AddParsedSubObject(__BuildControlUpdatePanel1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    </div>" & vbCrLf & "                    <div class=""spacerdiv""></div>" & vbCrLf & "                    <div class=""spacerdiv""></div>" & vbCrLf & "                    <div class=""spacerdiv""></div>" & vbCrLf & "                </div>" & vbCrLf & "            </div>" & vbCrLf & "        </div>" & vbCrLf & "    "))
             Return frm
         End Function
@@ -691,15 +641,11 @@ Namespace ASP
             ' Runs before any control is created, so any culture set in InitializeCulture is
             ' already in effect when rows bind and format their dates.
             InitializeCulture()
-            Dim head As HtmlHead
-            Dim frm As HtmlForm
             Dim parser As IParserAccessor = __ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">" & vbCrLf & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf))
-            head = __BuildControl__control2()
-            parser.AddParsedSubObject(head)
+            parser.AddParsedSubObject(__BuildControl__control2())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "<body>" & vbCrLf & "    "))
-            frm = __BuildControlform1()
-            parser.AddParsedSubObject(frm)
+            parser.AddParsedSubObject(__BuildControlform1())
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf & vbCrLf & vbCrLf))
         End Sub
 
